@@ -1,0 +1,96 @@
+' Drives the real EMP form against the database that db/setup.sh starts (TNS_ADMIN naming db/).
+Public Class EmpFormTests
+    Private ReadOnly db As New NpgsqlConnection("Host=localhost;Port=5433;Database=emp;Username=appuser;Password=" & PassWord)
+
+    ' Each test starts from the rows of db/emp.sql.
+    Public Sub New()
+        db.Open()
+        Sql("DROP TABLE emp;" & IO.File.ReadAllText(IO.Path.Combine(Environment.GetEnvironmentVariable("TNS_ADMIN"), "emp.sql")))
+    End Sub
+
+    ' 閉 ends the whole process, so it runs in a child: this assembly started as a program.
+    Public Shared Function Main() As Integer
+        Dim form As New EMP_Sample1()
+        form.Show()
+        form.CloseForm.PerformClick()
+        Return 3
+    End Function
+
+    Private Function Sql(ByVal text As String) As Object
+        Return New NpgsqlCommand(text, db).ExecuteScalar()
+    End Function
+
+    ' Runs the action, reading and closing every message box that it shows.
+    Private Shared Function Messages(ByVal action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                    seen.Add(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                    box.Close()
+                Next
+            End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        Return seen
+    End Function
+
+    Private Shared Function Opened() As EMP_Sample1
+        Dim form As New EMP_Sample1()
+        Assert.Empty(Messages(AddressOf form.Show))
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub OpenShowsTheFirstEmployee()
+        Using form = Opened()
+            Assert.Equal({"AOKI", "3000.00", "10"}, {form.TextBox_ename.Text, form.TextBox_sal.Text, form.TextBox_dept.Text})
+            Assert.StartsWith("1990", form.TextBox_hiredate.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpenWithAWrongPasswordShowsTheConnectionError()
+        Dim saved = PassWord
+        PassWord = "wrong"
+        Try
+            Using form As New EMP_Sample1()
+                Dim seen = Messages(AddressOf form.Show)
+                Assert.Equal(3, seen.Count)
+                Assert.Contains("password authentication failed", seen(0))
+                Assert.Equal("読み込み処理でエラーが発生しました", seen(1))
+            End Using
+        Finally
+            PassWord = saved
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NextAndPrevWalkEveryRowOnceAndStopAtTheEnds()
+        Using form = Opened()
+            Dim names As New List(Of String) From {form.TextBox_ename.Text}
+            For i = 2 To 5
+                Assert.Empty(Messages(AddressOf form.NextRow.PerformClick))
+                names.Add(form.TextBox_ename.Text)
+            Next
+            Assert.Equal({"AOKI", "BABA", "CHIBA", "DOI", "ENDO"}, names)
+            Assert.Equal({"最終行です。これより先にデータはありません"}, Messages(AddressOf form.NextRow.PerformClick))
+            Assert.Equal("ENDO", form.TextBox_ename.Text)
+            For i = 4 To 1 Step -1
+                Assert.Empty(Messages(AddressOf form.PrivRow.PerformClick))
+                Assert.Equal(names(i - 1), form.TextBox_ename.Text)
+            Next
+            Assert.Equal({"先頭行です。これより前にデータはありません"}, Messages(AddressOf form.PrivRow.PerformClick))
+            Assert.Equal("AOKI", form.TextBox_ename.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseEndsTheProgram()
+        Dim child = Diagnostics.Process.Start("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "tests.exe") & """")
+        Assert.True(child.WaitForExit(60000))
+        Assert.Equal(0, child.ExitCode)
+    End Sub
+End Class
