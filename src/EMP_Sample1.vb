@@ -108,6 +108,7 @@ Public Class EMP_Sample1
         ocmb = New OracleCommandBuilder(da) '更新・追加コマンド取得用コマンドビルダインスタンス
         tran = con.BeginTransaction()
         Try
+            bm.EndCurrentEdit()   'ボックスの編集を現在行に確定する
             da.Update(ds, "EMP")  'ds内のデータセットの中のEMPテーブルに対し更新や追加の処理を行う
             tran.Commit()         '完了したらコミットする
             ' Without clearing, Fill would append the reloaded rows after the existing ones.

@@ -37,6 +37,17 @@ Public Class EmpFormTests
         Return seen
     End Function
 
+    ' As a user does: the box takes the focus, and a click on a button takes it away again.
+    Private Shared Sub Type(ByVal box As TextBox, ByVal text As String)
+        box.Focus()
+        box.Text = text
+    End Sub
+
+    Private Shared Function Press(ByVal button As Button) As List(Of String)
+        button.Focus()
+        Return Messages(AddressOf button.PerformClick)
+    End Function
+
     Private Shared Function Opened() As EMP_Sample1
         Dim form As New EMP_Sample1()
         Assert.Empty(Messages(AddressOf form.Show))
@@ -92,5 +103,42 @@ Public Class EmpFormTests
         Dim child = Diagnostics.Process.Start("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "tests.exe") & """")
         Assert.True(child.WaitForExit(60000))
         Assert.Equal(0, child.ExitCode)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateWritesTheEditOfTheCurrentRow()
+        Using form = Opened()
+            Type(form.TextBox_ename, "ABE")
+            Assert.Empty(Press(form.UpdateData))
+            Assert.Equal("ABE", Sql("SELECT ename FROM emp WHERE empno = 7101"))
+            ' Reloaded: PostgreSQL now reads the updated row last, so the first row is another.
+            Assert.Equal(Sql("SELECT ename FROM emp LIMIT 1"), form.TextBox_ename.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdateOfARowChangedByAnotherUserRollsEverythingBack()
+        Using form = Opened()
+            Sql("UPDATE emp SET sal = 1900 WHERE empno = 7102")
+            Type(form.TextBox_ename, "ABE")
+            Press(form.NextRow)
+            Type(form.TextBox_ename, "BANDO")
+            Assert.Equal({"7102:BANDOのデータが他のユーザーによって変更されています", "すべての変更は反映されていません"},
+                         Press(form.UpdateData))
+            Assert.Equal("AOKI", Sql("SELECT ename FROM emp WHERE empno = 7101"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdateThatTheDatabaseRefusesShowsItsErrorAndWritesNothing()
+        Using form = Opened()
+            Type(form.TextBox_sal, "999")
+            Press(form.NextRow)
+            Type(form.TextBox_ename, "BABABABABABABA")
+            Dim seen = Press(form.UpdateData)
+            Assert.Contains("value too long", seen(0))
+            Assert.Equal("更新処理でエラーが発生しました", seen(1))
+            Assert.Equal(3000D, CDec(Sql("SELECT sal FROM emp WHERE empno = 7101")))
+        End Using
     End Sub
 End Class
