@@ -78,6 +78,7 @@ Public Class EMP_Sample1
 
     Private Sub NextRow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NextRow.Click
 
+        If bm Is Nothing Then Exit Sub   '読み込みに失敗した場合は何もしない
         ' Position is zero-based, so with 14 rows the last is 13. With no rows Position is -1 and
         ' this branch runs too.
         If bm.Position + 1 = bm.Count Then
@@ -90,6 +91,7 @@ Public Class EMP_Sample1
 
     Private Sub PrivRow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrivRow.Click
 
+        If bm Is Nothing Then Exit Sub   '読み込みに失敗した場合は何もしない
         If bm.Position = 0 Then
             MsgBox("先頭行です。これより前にデータはありません", 64)
         Else
@@ -103,12 +105,14 @@ Public Class EMP_Sample1
         Dim tran As OracleTransaction
         Dim i As Int32
 
+        If bm Is Nothing Then Exit Sub   '読み込みに失敗した場合は何もしない
         ' The builder derives the update, insert and delete commands from the select command, so
         ' that select must keep EMPNO to identify each row.
         ocmb = New OracleCommandBuilder(da) '更新・追加コマンド取得用コマンドビルダインスタンス
         tran = con.BeginTransaction()
         Try
             bm.EndCurrentEdit()   'ボックスの編集を現在行に確定する
+            da.AcceptChangesDuringUpdate = False  'ロールバックに備え、書いた行も変更ありのまま残す
             da.Update(ds, "EMP")  'ds内のデータセットの中のEMPテーブルに対し更新や追加の処理を行う
             tran.Commit()         '完了したらコミットする
             ' Without clearing, Fill would append the reloaded rows after the existing ones.
@@ -119,7 +123,8 @@ Public Class EMP_Sample1
             ' longer match the database.
             MsgBox(ex.Row.Item("EMPNO") & ":" & ex.Row.Item("ENAME") & "のデータが他のユーザーによって変更されています", 64)
             MsgBox("すべての変更は反映されていません", 48)
-            ' Rollback also undoes rows already written earlier in the same Update call.
+            ' Rollback also undoes rows already written earlier in the same Update call; their edits
+            ' stay pending in ds for the next Update.
             tran.Rollback() '失敗した場合は全ての処理をロールバック
         Catch ex As OracleException
             '処理が失敗した場合

@@ -68,6 +68,15 @@ Public Class OracleDataAdapter
 
     Public Property SelectCommand As OracleCommand
 
+    Public Property AcceptChangesDuringUpdate As Boolean
+        Get
+            Return Inner.AcceptChangesDuringUpdate
+        End Get
+        Set(ByVal value As Boolean)
+            Inner.AcceptChangesDuringUpdate = value
+        End Set
+    End Property
+
     ' Like every ADO.NET adapter, opens a closed connection itself and closes it after.
     Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
         Dim con = SelectCommand.Connection

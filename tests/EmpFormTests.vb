@@ -72,6 +72,10 @@ Public Class EmpFormTests
                 Assert.Equal(3, seen.Count)
                 Assert.Contains("password authentication failed", seen(0))
                 Assert.Equal("読み込み処理でエラーが発生しました", seen(1))
+                ' Nothing was read: the buttons do nothing.
+                Assert.Empty(Press(form.NextRow))
+                Assert.Empty(Press(form.PrivRow))
+                Assert.Empty(Press(form.UpdateData))
             End Using
         Finally
             PassWord = saved
@@ -126,6 +130,10 @@ Public Class EmpFormTests
             Assert.Equal({"7102:BANDOのデータが他のユーザーによって変更されています", "すべての変更は反映されていません"},
                          Press(form.UpdateData))
             Assert.Equal("AOKI", Sql("SELECT ename FROM emp WHERE empno = 7101"))
+            ' The other user takes the change back: a second 反映 writes both edits.
+            Sql("UPDATE emp SET sal = 1800 WHERE empno = 7102")
+            Assert.Empty(Press(form.UpdateData))
+            Assert.Equal("ABE BANDO", Sql("SELECT string_agg(ename, ' ' ORDER BY empno) FROM emp WHERE empno < 7103"))
         End Using
     End Sub
 
