@@ -87,17 +87,17 @@ Public Class EmpFormTests
         Using form = Opened()
             Dim names As New List(Of String) From {form.TextBox_ename.Text}
             For i = 2 To 5
-                Assert.Empty(Messages(AddressOf form.NextRow.PerformClick))
+                Assert.Empty(Press(form.NextRow))
                 names.Add(form.TextBox_ename.Text)
             Next
             Assert.Equal({"AOKI", "BABA", "CHIBA", "DOI", "ENDO"}, names)
-            Assert.Equal({"最終行です。これより先にデータはありません"}, Messages(AddressOf form.NextRow.PerformClick))
+            Assert.Equal({"最終行です。これより先にデータはありません"}, Press(form.NextRow))
             Assert.Equal("ENDO", form.TextBox_ename.Text)
             For i = 4 To 1 Step -1
-                Assert.Empty(Messages(AddressOf form.PrivRow.PerformClick))
+                Assert.Empty(Press(form.PrivRow))
                 Assert.Equal(names(i - 1), form.TextBox_ename.Text)
             Next
-            Assert.Equal({"先頭行です。これより前にデータはありません"}, Messages(AddressOf form.PrivRow.PerformClick))
+            Assert.Equal({"先頭行です。これより前にデータはありません"}, Press(form.PrivRow))
             Assert.Equal("AOKI", form.TextBox_ename.Text)
         End Using
     End Sub
