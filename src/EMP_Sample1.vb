@@ -23,7 +23,7 @@ Public Class EMP_Sample1
         Dim ocom As OracleCommand
 
         '前に開いているコネクションを閉じる
-        If con.State <> 0 Then
+        If con.State <> ConnectionState.Closed Then
             con.Close()
         End If
 
@@ -63,10 +63,10 @@ Public Class EMP_Sample1
 
             Dim errs As OracleErrorCollection = ex.Errors
 
-            MsgBox("読み込み処理でエラーが発生しました", 64)
+            MsgBox("読み込み処理でエラーが発生しました", MsgBoxStyle.Information)
 
             For j = 0 To errs.Count - 1
-                MsgBox(errs(j).Message, 16)
+                MsgBox(errs(j).Message, MsgBoxStyle.Critical)
             Next
         End Try
 
@@ -82,7 +82,7 @@ Public Class EMP_Sample1
         ' Position is zero-based, so with 14 rows the last is 13. With no rows Position is -1 and
         ' this branch runs too.
         If bm.Position + 1 = bm.Count Then
-            MsgBox("最終行です。これより先にデータはありません", 64)
+            MsgBox("最終行です。これより先にデータはありません", MsgBoxStyle.Information)
         Else
             bm.Position = bm.Position + 1
         End If
@@ -93,7 +93,7 @@ Public Class EMP_Sample1
 
         If bm Is Nothing Then Exit Sub   '読み込みに失敗した場合は何もしない
         If bm.Position = 0 Then
-            MsgBox("先頭行です。これより前にデータはありません", 64)
+            MsgBox("先頭行です。これより前にデータはありません", MsgBoxStyle.Information)
         Else
             bm.Position = bm.Position - 1
         End If
@@ -121,8 +121,8 @@ Public Class EMP_Sample1
         Catch ex As DBConcurrencyException
             ' Raised when a generated update affects no row because the row's original values no
             ' longer match the database.
-            MsgBox(ex.Row.Item("EMPNO") & ":" & ex.Row.Item("ENAME") & "のデータが他のユーザーによって変更されています", 64)
-            MsgBox("すべての変更は反映されていません", 48)
+            MsgBox(ex.Row.Item("EMPNO") & ":" & ex.Row.Item("ENAME") & "のデータが他のユーザーによって変更されています", MsgBoxStyle.Information)
+            MsgBox("すべての変更は反映されていません", MsgBoxStyle.Exclamation)
             ' Rollback also undoes rows already written earlier in the same Update call; their edits
             ' stay pending in ds for the next Update.
             tran.Rollback() '失敗した場合は全ての処理をロールバック
@@ -131,10 +131,10 @@ Public Class EMP_Sample1
             Dim errs As OracleErrorCollection = ex.Errors
 
             For i = 0 To errs.Count - 1
-                MsgBox(errs(i).Message, 16)
+                MsgBox(errs(i).Message, MsgBoxStyle.Critical)
             Next
 
-            MsgBox("更新処理でエラーが発生しました", 48)
+            MsgBox("更新処理でエラーが発生しました", MsgBoxStyle.Exclamation)
             tran.Rollback() '失敗した場合は全ての処理をロールバック
         End Try
 
